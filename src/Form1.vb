@@ -25,14 +25,18 @@ Public Class Form1
     Private Quit As String
     Private RecTime As String
 
+    Public Sub New()
+        ' The designer's spin box values are saved into this folder, so it must exist first.
+        If My.Computer.FileSystem.DirectoryExists(CD) = False Then
+            My.Computer.FileSystem.CreateDirectory(CD)
+        End If
+        InitializeComponent()
+    End Sub
+
     Private Sub Form1_Load(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles MyBase.Load
 
         ' The countdown must run only while a recording is in progress.
         Timer1.Stop()
-
-        If My.Computer.FileSystem.DirectoryExists(CD) = False Then
-            My.Computer.FileSystem.CreateDirectory(CD)
-        End If
 
         If My.Computer.FileSystem.FileExists(CD & "\Channel.txt") = True Then
             Dim Selected As String = My.Computer.FileSystem.ReadAllText(CD & "\Channel.txt")
