@@ -5,15 +5,18 @@ Public Class Form1
     ''' directory rather than the program's folder.
     ''' </summary>
     Private CD As String = My.Computer.FileSystem.CurrentDirectory + "\Settings"
-    Private OutFile As String
+    ''' <summary>
+    ''' Until a folder is chosen, recordings go to the current directory.
+    ''' </summary>
+    Private OutFile As String = My.Computer.FileSystem.CurrentDirectory
     Private Address As String
     Private Extension As String
     Private ShowName As String
     Private Hours As String
     Private Minutes As String
     ''' <summary>
-    ''' This is fixed when the form is created, while Day and the year are taken later, at the
-    ''' moment recording starts.
+    ''' This is set again with Day at the moment recording starts, while the year is taken each
+    ''' time the file name is built.
     ''' </summary>
     Private MonthNum As String = Month(Date.Today)
     Private Day As String
@@ -146,9 +149,9 @@ Public Class Form1
             If My.Computer.FileSystem.FileExists(CD & "\Date.txt") = True Then
                 My.Computer.FileSystem.DeleteFile(CD & "\Date.txt")
             End If
-            ' The date goes through the current culture's short date format. Splitting on "/" and
-            ' taking the second field gives the day only for a month/day/year pattern.
-            My.Computer.FileSystem.WriteAllText(CD & "\Date.txt", CStr(Date.Today), True)
+            ' The date is written as month/day/year whatever the culture, so splitting on "/" and
+            ' taking the second field gives the day.
+            My.Computer.FileSystem.WriteAllText(CD & "\Date.txt", Date.Today.ToString("M/d/yyyy", Globalization.CultureInfo.InvariantCulture), True)
             Dim objReader As FileIO.TextFieldParser = My.Computer.FileSystem.OpenTextFieldParser(CD & "\Date.txt")
             objReader.SetDelimiters("/")
             Dim Arr() As String
@@ -164,6 +167,7 @@ Public Class Form1
                 End If
             Next
             Day = Day2
+            MonthNum = Month(Date.Today)
 
             objReader.Close()
             objReader.Dispose()
@@ -309,7 +313,7 @@ Public Class Form1
         If My.Computer.FileSystem.FileExists(CD & "\Date.txt") = True Then
             My.Computer.FileSystem.DeleteFile(CD & "\Date.txt")
         End If
-        My.Computer.FileSystem.WriteAllText(CD & "\Date.txt", CStr(Date.Today), True)
+        My.Computer.FileSystem.WriteAllText(CD & "\Date.txt", Date.Today.ToString("M/d/yyyy", Globalization.CultureInfo.InvariantCulture), True)
         Dim objReader As FileIO.TextFieldParser = My.Computer.FileSystem.OpenTextFieldParser(CD & "\Date.txt")
         objReader.SetDelimiters("/")
         Dim Arr() As String
@@ -325,6 +329,7 @@ Public Class Form1
             End If
         Next
         Day = Day2
+        MonthNum = Month(Date.Today)
 
         objReader.Close()
         objReader.Dispose()
@@ -339,6 +344,8 @@ Public Class Form1
 
         HiddenProcess.Arguments = Address & " -dumpstream -dumpfile " & """" & OutFile & ShowName & " - " & MonthName(MonthNum) & " " & Day & ", " & Year(Today) & Extension & """"
 
+        ' A recording still running from an earlier Start is ended, as this one replaces it.
+        If RecordWait IsNot Nothing AndAlso Not RecordWait.HasExited Then RecordWait.Kill()
         RecordWait = System.Diagnostics.Process.Start(HiddenProcess)
 
     End Sub
@@ -363,8 +370,9 @@ Public Class Form1
         ' Only an exact zero ends the recording. The timer keeps ticking afterwards, but the count
         ' moves below zero, so Kill runs once per start.
         If RecTime = 0 Then
-            ' Ending MPlayer ends the dump, and whatever has been written stays in the file.
-            RecordWait.Kill()
+            ' Ending MPlayer ends the dump, and whatever has been written stays in the file. MPlayer
+            ' may have ended already, for example when the stream could not be reached.
+            If Not RecordWait.HasExited Then RecordWait.Kill()
 
             ' This path must be built the same way as the MPlayer arguments, or the message names
             ' a different file.

@@ -9,6 +9,7 @@ Public Class RecorderTests
     Private ReadOnly Said As New List(Of String)
     Private ReadOnly Answerer As New Timer With {.Interval = 20}
     Private Recorder As Form1
+    Private ReadOnly Culture As Globalization.CultureInfo = Globalization.CultureInfo.CurrentCulture
 
     Public Sub New()
         IO.Directory.CreateDirectory(Work)
@@ -18,6 +19,7 @@ Public Class RecorderTests
     Public Sub Dispose() Implements IDisposable.Dispose
         Answerer.Dispose()
         Recorder?.Dispose()
+        Threading.Thread.CurrentThread.CurrentCulture = Culture
     End Sub
 
     <Fact>
@@ -76,7 +78,8 @@ Public Class RecorderTests
 
     <Fact>
     Public Sub CloseWhenFinishedIsSavedAndClosesTheProgramOnceARecordingEnds()
-        FakeMPlayer()
+        ' MPlayer ends before the countdown does, as when the stream can't be reached.
+        FakeMPlayer("true")
         Open()
         Recorder.CheckBox1.Checked = True
         Assert.Equal("1", Saved("Exit.txt"))
@@ -92,11 +95,21 @@ Public Class RecorderTests
         Open()
         Recorder.Button1.PerformClick()
         Assert.Equal("Select a studio to record from!", Said.Single())
+        ' A culture whose short date is day.month.year still gives the day.
+        Threading.Thread.CurrentThread.CurrentCulture = New Globalization.CultureInfo("de-DE")
+        ' A second Start ends the recording that the first one began.
+        Recorder.ComboBox1.SelectedIndex = 2
+        Recorder.Button1.PerformClick()
+        Pump(Function() IO.File.Exists("MPlayer.txt"))
+        Dim First = IO.File.ReadAllLines("MPlayer.txt")(0)
+        IO.File.Delete("MPlayer.txt")
         Dim Arguments = Record(2)
-        Dim File = Work & "\Show - " & Date.Today.ToString("MMMM dd, yyyy") & ".mp3"
+        Dim File = Work & "\Show - " & Date.Today.ToString("MMMM d, yyyy") & ".mp3"
         Assert.Equal({"http://203.0.113.10:9448", "-dumpstream", "-dumpfile", File}, Arguments.Skip(1))
-        Pump(Function() Not IO.Directory.Exists("/proc/" & Arguments(0)))
-        Assert.False(IO.Directory.Exists("/proc/" & Arguments(0)), "MPlayer.exe still runs")
+        For Each Recording In {First, Arguments(0)}
+            Pump(Function() Not IO.Directory.Exists("/proc/" & Recording))
+            Assert.False(IO.Directory.Exists("/proc/" & Recording), "MPlayer.exe still runs")
+        Next
         Assert.Equal("The broadcast, Show, has been recorded and saved as """ & File & """", Said.Last())
         Assert.True(Recorder.Visible)
     End Sub
@@ -105,15 +118,15 @@ Public Class RecorderTests
     Public Sub LaunchingWithStartRecordsAtOnceFromTheSavedSettings()
         FakeMPlayer()
         Save("Channel.txt", "Studio A === WMedia Player = 32k")
-        Save("OutputFiles.txt", Work)
         Save("Broadcast.txt", "\Show")
+        ' No folder has been chosen, so the recording goes to the current directory.
         Using Program = Process.Start("mono", """" & GetType(Form1).Assembly.Location & """ Start")
             Pump(Function() IO.File.Exists("MPlayer.txt"))
             Program.Kill()
         End Using
         Dim Arguments = IO.File.ReadAllLines("MPlayer.txt")
         Process.GetProcessById(Arguments(0)).Kill()
-        Dim File = Work & "\Show - " & Date.Today.ToString("MMMM dd, yyyy") & ".wma"
+        Dim File = Work & "\Show - " & Date.Today.ToString("MMMM d, yyyy") & ".wma"
         Assert.Equal({"mms://wm.stream.example/studio-a", "-dumpstream", "-dumpfile", File}, Arguments.Skip(1))
     End Sub
 
@@ -122,8 +135,6 @@ Public Class RecorderTests
     ''' shows answered here.
     ''' </summary>
     Private Sub Open()
-        ' The program takes the day from the short date as month/day/year.
-        Threading.Thread.CurrentThread.CurrentCulture = Globalization.CultureInfo.InvariantCulture
         AddHandler Answerer.Tick, AddressOf Answer
         Answerer.Start()
         Recorder = New Form1
@@ -147,10 +158,11 @@ Public Class RecorderTests
     End Function
 
     ''' <summary>
-    ''' Puts on PATH an MPlayer.exe that records its process number and arguments, one a line.
+    ''' Puts on PATH an MPlayer.exe that records its process number and arguments, one a line, and
+    ''' then runs this command in their place.
     ''' </summary>
-    Private Sub FakeMPlayer()
-        IO.File.WriteAllText("MPlayer.exe", "#!/bin/sh" & vbLf & "printf '%s\n' $$ ""$@"" > MPlayer.tmp && mv MPlayer.tmp MPlayer.txt" & vbLf & "exec sleep 60" & vbLf)
+    Private Sub FakeMPlayer(Optional Runs As String = "sleep 60")
+        IO.File.WriteAllText("MPlayer.exe", "#!/bin/sh" & vbLf & "printf '%s\n' $$ ""$@"" > MPlayer.tmp && mv MPlayer.tmp MPlayer.txt" & vbLf & "exec " & Runs & vbLf)
         Process.Start("chmod", "+x MPlayer.exe").WaitForExit()
         Environment.SetEnvironmentVariable("PATH", Work & ":" & Environment.GetEnvironmentVariable("PATH"))
     End Sub
