@@ -8,7 +8,7 @@ Public Class Form1
     ''' <summary>
     ''' Until a folder is chosen, recordings go to the current directory.
     ''' </summary>
-    Private OutFile As String = My.Computer.FileSystem.CurrentDirectory
+    Private OutputFolder As String = My.Computer.FileSystem.CurrentDirectory
     Private Address As String
     Private Extension As String
     Private ShowName As String
@@ -49,7 +49,7 @@ Public Class Form1
         End If
 
         If My.Computer.FileSystem.FileExists(CD & "\OutputFiles.txt") = True Then
-            OutFile = My.Computer.FileSystem.ReadAllText(CD & "\OutputFiles.txt")
+            OutputFolder = My.Computer.FileSystem.ReadAllText(CD & "\OutputFiles.txt")
         End If
 
         If My.Computer.FileSystem.FileExists(CD & "\Broadcast.txt") = True Then
@@ -183,7 +183,7 @@ Public Class Form1
             ' This builds "<folder>\<name> - <month name> <day>, <year><extension>". ShowName
             ' supplies the backslash after the folder, and the quotes keep a path with spaces as
             ' one argument. -dumpstream -dumpfile saves the stream as received, without decoding.
-            HiddenProcess.Arguments = Address & " -dumpstream -dumpfile " & """" & OutFile & ShowName & " - " & MonthName(MonthNum) & " " & Day & ", " & Year(Today) & Extension & """"
+            HiddenProcess.Arguments = Address & " -dumpstream -dumpfile " & """" & OutputFolder & ShowName & " - " & MonthName(MonthNum) & " " & Day & ", " & Year(Today) & Extension & """"
 
             ' The process is kept so Timer1_Tick can end it.
             RecordWait = System.Diagnostics.Process.Start(HiddenProcess)
@@ -245,12 +245,12 @@ Public Class Form1
         If FolderGrabber.ShowDialog() = Windows.Forms.DialogResult.OK Then
             ' SelectedPath is stored without a trailing separator because ShowName begins with
             ' one.
-            OutFile = FolderGrabber.SelectedPath
+            OutputFolder = FolderGrabber.SelectedPath
 
             If My.Computer.FileSystem.FileExists(CD & "\OutputFiles.txt") = True Then
                 My.Computer.FileSystem.DeleteFile(CD & "\OutputFiles.txt")
             End If
-            My.Computer.FileSystem.WriteAllText(CD & "\OutputFiles.txt", OutFile, True)
+            My.Computer.FileSystem.WriteAllText(CD & "\OutputFiles.txt", OutputFolder, True)
 
         End If
 
@@ -342,7 +342,7 @@ Public Class Form1
 
         End With
 
-        HiddenProcess.Arguments = Address & " -dumpstream -dumpfile " & """" & OutFile & ShowName & " - " & MonthName(MonthNum) & " " & Day & ", " & Year(Today) & Extension & """"
+        HiddenProcess.Arguments = Address & " -dumpstream -dumpfile " & """" & OutputFolder & ShowName & " - " & MonthName(MonthNum) & " " & Day & ", " & Year(Today) & Extension & """"
 
         ' A recording still running from an earlier Start is ended, as this one replaces it.
         If RecordWait IsNot Nothing AndAlso Not RecordWait.HasExited Then RecordWait.Kill()
@@ -376,7 +376,7 @@ Public Class Form1
 
             ' This path must be built the same way as the MPlayer arguments, or the message names
             ' a different file.
-            MsgBox("The broadcast, " & TextBox1.Text & ", " & "has been recorded and saved as """ & OutFile & ShowName & " - " & MonthName(MonthNum) & " " & Day & ", " & Year(Today) & Extension & """")
+            MsgBox("The broadcast, " & TextBox1.Text & ", " & "has been recorded and saved as """ & OutputFolder & ShowName & " - " & MonthName(MonthNum) & " " & Day & ", " & Year(Today) & Extension & """")
 
             If CheckBox1.Checked = True Then
                 ' This lets an unattended command-line run close itself when done.
