@@ -24,7 +24,7 @@ Public Class Form1
     Private Day2 As String
     Private Day3 As String
     Private TickCount As String
-    Private RecordWait As Process
+    Private Recording As Process
     Private Quit As String
     Private RecTime As String
 
@@ -186,7 +186,7 @@ Public Class Form1
             HiddenProcess.Arguments = Address & " -dumpstream -dumpfile " & """" & OutputFolder & ShowName & " - " & MonthName(MonthNum) & " " & Day & ", " & Year(Today) & Extension & """"
 
             ' The process is kept so Timer1_Tick can end it.
-            RecordWait = System.Diagnostics.Process.Start(HiddenProcess)
+            Recording = System.Diagnostics.Process.Start(HiddenProcess)
 
         End If
 
@@ -345,8 +345,8 @@ Public Class Form1
         HiddenProcess.Arguments = Address & " -dumpstream -dumpfile " & """" & OutputFolder & ShowName & " - " & MonthName(MonthNum) & " " & Day & ", " & Year(Today) & Extension & """"
 
         ' A recording still running from an earlier Start is ended, as this one replaces it.
-        If RecordWait IsNot Nothing AndAlso Not RecordWait.HasExited Then RecordWait.Kill()
-        RecordWait = System.Diagnostics.Process.Start(HiddenProcess)
+        If Recording IsNot Nothing AndAlso Not Recording.HasExited Then Recording.Kill()
+        Recording = System.Diagnostics.Process.Start(HiddenProcess)
 
     End Sub
 
@@ -372,7 +372,7 @@ Public Class Form1
         If RecTime = 0 Then
             ' Ending MPlayer ends the dump, and whatever has been written stays in the file. MPlayer
             ' may have ended already, for example when the stream could not be reached.
-            If Not RecordWait.HasExited Then RecordWait.Kill()
+            If Not Recording.HasExited Then Recording.Kill()
 
             ' This path must be built the same way as the MPlayer arguments, or the message names
             ' a different file.
