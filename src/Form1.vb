@@ -172,9 +172,9 @@ Public Class Form1
             objReader.Close()
             objReader.Dispose()
 
-            Dim HiddenProcess As New ProcessStartInfo
+            Dim MPlayerStart As New ProcessStartInfo
 
-            With HiddenProcess
+            With MPlayerStart
 
                 .FileName = "MPlayer.exe"
 
@@ -183,10 +183,10 @@ Public Class Form1
             ' This builds "<folder>\<name> - <month name> <day>, <year><extension>". ShowName
             ' supplies the backslash after the folder, and the quotes keep a path with spaces as
             ' one argument. -dumpstream -dumpfile saves the stream as received, without decoding.
-            HiddenProcess.Arguments = Address & " -dumpstream -dumpfile " & """" & OutputFolder & ShowName & " - " & MonthName(MonthNum) & " " & Day & ", " & Year(Today) & Extension & """"
+            MPlayerStart.Arguments = Address & " -dumpstream -dumpfile " & """" & OutputFolder & ShowName & " - " & MonthName(MonthNum) & " " & Day & ", " & Year(Today) & Extension & """"
 
             ' The process is kept so Timer1_Tick can end it.
-            Recording = System.Diagnostics.Process.Start(HiddenProcess)
+            Recording = System.Diagnostics.Process.Start(MPlayerStart)
 
         End If
 
@@ -334,19 +334,19 @@ Public Class Form1
         objReader.Close()
         objReader.Dispose()
 
-        Dim HiddenProcess As New ProcessStartInfo
+        Dim MPlayerStart As New ProcessStartInfo
 
-        With HiddenProcess
+        With MPlayerStart
 
             .FileName = "MPlayer.exe"
 
         End With
 
-        HiddenProcess.Arguments = Address & " -dumpstream -dumpfile " & """" & OutputFolder & ShowName & " - " & MonthName(MonthNum) & " " & Day & ", " & Year(Today) & Extension & """"
+        MPlayerStart.Arguments = Address & " -dumpstream -dumpfile " & """" & OutputFolder & ShowName & " - " & MonthName(MonthNum) & " " & Day & ", " & Year(Today) & Extension & """"
 
         ' A recording still running from an earlier Start is ended, as this one replaces it.
         If Recording IsNot Nothing AndAlso Not Recording.HasExited Then Recording.Kill()
-        Recording = System.Diagnostics.Process.Start(HiddenProcess)
+        Recording = System.Diagnostics.Process.Start(MPlayerStart)
 
     End Sub
 
